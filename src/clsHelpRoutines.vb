@@ -93,8 +93,8 @@ Public Class clsHelpRoutines
         Try
             Text = HTML
 
-            Text = Text.Replace(vbCr, " ")
             Text = Text.Replace(vbCrLf, " ")
+            Text = Text.Replace(vbCr, " ")
             Text = Text.Replace(vbTab, String.Empty)
 
             ' Remove multiple spaces

@@ -63,6 +63,11 @@ Public Class clsSyntax : Inherits clsXml
         ' fills the four sub-objects if it has an apiinfo element. When no apiinfo element is
         ' found, for example because the file was not found, every value reads as "".
         oXmlRootNode = clsXml.GetNode(Me.XmlDoc, sMAIN_NODE, FileName)
+        If oXmlRootNode Is Nothing Then
+            GetOwnAttributes(Nothing)
+        Else
+            GetOwnAttributes(oXmlRootNode.Attributes)
+        End If
 
         ' Get all info
         oDefinitions = New clsDefinitions(oXmlRootNode)
@@ -146,7 +151,19 @@ Public Class clsSyntax : Inherits clsXml
         End Get
     End Property
 
+    ''' <summary>
+    ''' Reads the attributes that only a syntax file's apiinfo element carries: the charset, ""
+    ''' when the attribute or the element is missing.
+    ''' </summary>
     Private Sub GetOwnAttributes(ByVal oXmlAttributes As Xml.XmlAttributeCollection)
+        Dim oCharset As Xml.XmlNode = Nothing
+
+        If oXmlAttributes IsNot Nothing Then oCharset = oXmlAttributes.GetNamedItem("charset")
+        If oCharset Is Nothing Then
+            sCharset = ""
+        Else
+            sCharset = oCharset.Value
+        End If
     End Sub
 
     ''' <summary>

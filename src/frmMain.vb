@@ -217,7 +217,7 @@ Public Class frmMain
 
         Me.cntMenuSelectedCopy.Image = Me.mnuEditCopy.Image
         Me.cntMenuSelectedCut.Image = Me.mnuEditCut.Image
-        Me.cntMenuSelectedDelete.Image = Me.mnuEditCut.Image
+        Me.cntMenuSelectedDelete.Image = Me.mnuEditDelete.Image
 
         Me.cntMenuSelectedCopy.Text = Me.mnuEditCopy.Text
         Me.cntMenuSelectedCut.Text = Me.mnuEditCut.Text
@@ -1629,15 +1629,15 @@ Public Class frmMain
 
 
 #Region " Clipboard Copy/Cut/Delete "
-    Private Sub mnuEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditCopy.Click, cmdSelCopy.Click
+    Private Sub mnuEditCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditCopy.Click, cmdSelCopy.Click, cntMenuSelectedCopy.Click
         dgSelectedCopy()
 
     End Sub
-    Private Sub mnuEditCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditCut.Click, cmdSelCut.Click
+    Private Sub mnuEditCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditCut.Click, cmdSelCut.Click, cntMenuSelectedCut.Click
         dgSelectedCut()
     End Sub
 
-    Private Sub mnuEditDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditDelete.Click, cmdSelDelete.Click
+    Private Sub mnuEditDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditDelete.Click, cmdSelDelete.Click, cntMenuSelectedDelete.Click
         dgSelectedDelete()
     End Sub
 
@@ -1705,10 +1705,13 @@ Public Class frmMain
     End Sub
 
     Private Sub dgSelectedDelete()
-        ' Removing a row shrinks SelectedRows, so walking from the last index down keeps the
-        ' remaining indices valid.
-        For index As Integer = Me.dgSelected.SelectedRows.Count - 1 To 0 Step -1
-            Me.dgSelected.Rows.Remove(Me.dgSelected.SelectedRows(index))
+        ' The rows are taken before any goes and are deleted from the table, which the grid
+        ' follows: Mono's grid neither deletes a bound row through Rows.Remove nor keeps
+        ' SelectedRows in step while rows go.
+        Dim lRows As List(Of DataRow) = Me.dgSelected.SelectedRows.Cast(Of DataGridViewRow) _
+                                        .Select(Function(r) CType(r.DataBoundItem, DataRowView).Row).ToList()
+        For Each oRow As DataRow In lRows
+            oRow.Delete()
         Next
     End Sub
 
