@@ -1708,9 +1708,9 @@ Public Class frmMain
         ' The rows are taken before any goes and are deleted from the table, which the grid
         ' follows: Mono's grid neither deletes a bound row through Rows.Remove nor keeps
         ' SelectedRows in step while rows go.
-        Dim lRows As List(Of DataRow) = Me.dgSelected.SelectedRows.Cast(Of DataGridViewRow) _
+        Dim oRows As List(Of DataRow) = Me.dgSelected.SelectedRows.Cast(Of DataGridViewRow) _
                                         .Select(Function(r) CType(r.DataBoundItem, DataRowView).Row).ToList()
-        For Each oRow As DataRow In lRows
+        For Each oRow As DataRow In oRows
             oRow.Delete()
         Next
     End Sub
