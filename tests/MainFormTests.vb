@@ -18,9 +18,9 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub OpenApiOffersTheCategoriesOfItsValidFiles()
-        Dim sPartial As String = Path.Combine(DataFolder("API"), "Partial")
+        Dim sPartial As String = Path.Combine(clsXml.GetPath("API"), "Partial")
         Directory.CreateDirectory(sPartial)
-        File.Copy(Path.Combine(DataFolder("API"), "Win32", "constants.xml"), Path.Combine(sPartial, "constants.xml"))
+        File.Copy(Path.Combine(clsXml.GetPath("API"), "Win32", "constants.xml"), Path.Combine(sPartial, "constants.xml"))
         Try
             RunOnUi(Sub()
                         Dim f As frmMain = StartMain()
@@ -85,8 +85,8 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub ChoosingASyntaxChangesPreviewAndVisibilityButtons()
-        Dim sNoInternal As String = Path.Combine(DataFolder("Syntax"), "NoInternal.xml")
-        File.WriteAllText(sNoInternal, File.ReadAllText(Path.Combine(DataFolder("Syntax"), "VBNET.xml")) _
+        Dim sNoInternal As String = Path.Combine(clsXml.GetPath("Syntax"), "NoInternal.xml")
+        File.WriteAllText(sNoInternal, File.ReadAllText(Path.Combine(clsXml.GetPath("Syntax"), "VBNET.xml")) _
                           .Replace("proglang=""VB.NET""", "proglang=""No Internal""") _
                           .Replace("<def name=""Internal"">Friend</def>", ""))
         Try

@@ -129,7 +129,7 @@ Friend Module modTestHelpers
     End Sub
 
     Public Sub SelectItem(ByVal oCombo As ToolStripComboBox, ByVal sText As String)
-        oCombo.SelectedIndex = oCombo.Items.Cast(Of Object).ToList().FindIndex(Function(o) o.ToString = sText)
+        oCombo.SelectedIndex = oCombo.FindStringExact(sText)
         Application.DoEvents()
     End Sub
 
@@ -137,7 +137,7 @@ Friend Module modTestHelpers
     ''' Chooses a category and waits until its entries are listed.
     ''' </summary>
     Public Sub SelectCategory(ByVal f As frmMain, ByVal sText As String)
-        f.cmbSelection.SelectedIndex = f.cmbSelection.Items.Cast(Of Object).ToList().FindIndex(Function(o) o.ToString = sText)
+        f.cmbSelection.SelectedIndex = f.cmbSelection.FindStringExact(sText)
         WaitFor(Function() f.tsCmbAPI.Enabled)
     End Sub
 
@@ -168,9 +168,5 @@ Friend Module modTestHelpers
 
     Public Function Preview() As String
         Return File.ReadAllText(Path.Combine(Path.GetTempPath(), "apiinfo_webdetail.htm"))
-    End Function
-
-    Public Function DataFolder(ByVal sName As String) As String
-        Return clsXml.GetPath(sName)
     End Function
 End Module
