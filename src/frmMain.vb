@@ -649,9 +649,11 @@ Public Class frmMain
     End Sub
 
     Private Sub dgAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgAll.KeyDown
-        ' Space copies all selected entries into dgSelected.
+        ' Space copies all selected entries into dgSelected; its key press does not reach
+        ' dgAll_KeyPress, so the filter stays as it is.
         If e.KeyCode = Keys.Space Then
             Me.CopySelectedEntries()
+            e.SuppressKeyPress = True
         End If
     End Sub
 
@@ -685,12 +687,6 @@ Public Class frmMain
     Private Sub dgSelected_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgSelected.SelectionChanged
         Me.pnlSelect.Enabled = (Me.dgSelected.SelectedRows.Count > 0)
         Me.PrepareHtmlView()
-    End Sub
-    Private Sub dgSelected_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgSelected.KeyUp
-        If e.KeyCode = Keys.Delete Then
-            'deletes all selected rows etc. from dgSelected
-            dgSelectedDelete()
-        End If
     End Sub
 
     Private Sub tsCmbAPI_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCmbAPI.SelectedIndexChanged
@@ -1707,12 +1703,15 @@ Public Class frmMain
     Private Sub dgSelectedDelete()
         ' The rows are taken before any goes and are deleted from the table, which the grid
         ' follows: Mono's grid neither deletes a bound row through Rows.Remove nor keeps
-        ' SelectedRows in step while rows go.
+        ' SelectedRows in step while rows go, so the preview waits until they are gone.
         Dim oRows As List(Of DataRow) = Me.dgSelected.SelectedRows.Cast(Of DataGridViewRow) _
                                         .Select(Function(r) CType(r.DataBoundItem, DataRowView).Row).ToList()
+        Me.bIgnoredgAllSelectionChange = True
         For Each oRow As DataRow In oRows
             oRow.Delete()
         Next
+        Me.bIgnoredgAllSelectionChange = False
+        Me.PrepareHtmlView()
     End Sub
 
     Private Sub cmdSelSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelSelectAll.Click

@@ -117,9 +117,11 @@ Public Class MainFormTests
                     Dim f As frmMain = StartMain()
                     Collect(f, "GetWindowRect")
                     SelectNames(f.dgAll, "Sleep", "GetTickCount")
-                    CallHandler(f, "dgAll_KeyDown", f.dgAll, New KeyEventArgs(Keys.Space))
+                    PressKey(f.dgAll, Keys.Space, " ")
                     Collect(f, "GetWindowRect")
                     Assert.Equal(New String() {"GetTickCount", "GetWindowRect", "Sleep"}, Names(f.dgSelected))
+                    Assert.Equal("", f.txtFilter.Text)
+                    Assert.Equal(11, f.dgAll.Rows.Count)
                 End Sub)
     End Sub
 
@@ -219,13 +221,14 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub DeleteKeyRemovesTheSelectedRows()
+    Public Sub DeleteKeyRemovesOnlyTheSelectedRows()
         RunOnUi(Sub()
                     Dim f As frmMain = StartMain()
-                    Collect(f, "Sleep", "GetTickCount", "DebugBreak")
-                    SelectNames(f.dgSelected, "Sleep", "DebugBreak")
-                    CallHandler(f, "dgSelected_KeyUp", f.dgSelected, New KeyEventArgs(Keys.Delete))
-                    Assert.Equal(New String() {"GetTickCount"}, Names(f.dgSelected))
+                    Collect(f, "Sleep", "GetTickCount", "DebugBreak", "GetWindowRect")
+                    f.dgSelected.Focus()
+                    f.dgSelected.CurrentCell = f.dgSelected.Rows(1).Cells(0)
+                    PressKey(f.dgSelected, Keys.Delete)
+                    Assert.Equal(New String() {"DebugBreak", "GetWindowRect", "Sleep"}, Names(f.dgSelected))
                 End Sub)
     End Sub
 

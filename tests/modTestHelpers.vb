@@ -64,11 +64,16 @@ Friend Module modTestHelpers
                              Catch ex As Exception
                                  oError = ExceptionDispatchInfo.Capture(ex)
                              Finally
-                                 For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                     oForm.Close()
-                                     oForm.Dispose()
-                                 Next
-                                 Application.DoEvents()
+                                 ' A failure while closing is reported too, not left to end the run.
+                                 Try
+                                     For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         oForm.Close()
+                                         oForm.Dispose()
+                                     Next
+                                     Application.DoEvents()
+                                 Catch ex As Exception
+                                     If oError Is Nothing Then oError = ExceptionDispatchInfo.Capture(ex)
+                                 End Try
                                  oDone.Set()
                              End Try
                          End Sub)
@@ -126,6 +131,22 @@ Friend Module modTestHelpers
     Public Sub CallHandler(ByVal f As frmMain, ByVal sHandler As String, ByVal oSender As Object, ByVal e As EventArgs)
         GetType(frmMain).GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {oSender, e})
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Hands a key to the control as the message loop does: key down, its character where it
+    ''' has one, key up, each first to PreProcessMessage, where the menus' shortcuts are.
+    ''' </summary>
+    Public Sub PressKey(ByVal oControl As Control, ByVal enKey As Keys, Optional ByVal sChar As String = "")
+        Const WM_KEYDOWN As Integer = &H100, WM_KEYUP As Integer = &H101, WM_CHAR As Integer = &H102
+        Dim oWndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim lMessages As New List(Of Message) From {Message.Create(oControl.Handle, WM_KEYDOWN, New IntPtr(enKey), IntPtr.Zero)}
+        If Len(sChar) > 0 Then lMessages.Add(Message.Create(oControl.Handle, WM_CHAR, New IntPtr(AscW(sChar)), IntPtr.Zero))
+        lMessages.Add(Message.Create(oControl.Handle, WM_KEYUP, New IntPtr(enKey), IntPtr.Zero))
+        For Each oMessage As Message In lMessages
+            If Not oControl.PreProcessMessage(oMessage) Then oWndProc.Invoke(oControl, New Object() {oMessage})
+            Application.DoEvents()
+        Next
     End Sub
 
     Public Sub SelectItem(ByVal oCombo As ToolStripComboBox, ByVal sText As String)
