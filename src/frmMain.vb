@@ -600,7 +600,8 @@ Public Class frmMain
         Dim fi As FileInfo
 
         ' The help file is opened through the shell only when it exists under the path
-        ' clsXml.GetPath returns; otherwise nothing happens.
+        ' clsXml.GetPath returns; otherwise nothing happens. On Unix the shell's part is
+        ' xdg-open, which Mono's shell start never hands a document to.
         sHelpPath = clsXml.GetPath()
 
         sHelpPath = Path.Combine(sHelpPath, "apiinfo.chm")
@@ -608,7 +609,11 @@ Public Class frmMain
         fi = New FileInfo(sHelpPath)
 
         If fi.Exists = True Then
-            System.Diagnostics.Process.Start(sHelpPath)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & sHelpPath & """")
+            Else
+                System.Diagnostics.Process.Start(sHelpPath)
+            End If
         End If
 
     End Sub

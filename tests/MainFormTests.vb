@@ -271,6 +271,28 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub HelpHandsTheShippedHelpFileToXdgOpen()
+        Dim sOpener As String = Path.Combine(clsXml.GetPath(), "opener")
+        Dim sOpened As String = Path.Combine(sOpener, "opened.txt")
+        Dim sHelp As String = Path.Combine(clsXml.GetPath(), "apiinfo.chm")
+        Dim sSearchPath As String = Environment.GetEnvironmentVariable("PATH")
+        File.Delete(sOpened)
+        Environment.SetEnvironmentVariable("PATH", sOpener & Path.PathSeparator & sSearchPath)
+        Try
+            RunOnUi(Sub()
+                        Dim f As frmMain = StartMain()
+                        PressKey(f, Keys.F1)
+                        f.mnuHelpHelp.PerformClick()
+                        WaitFor(Function() File.Exists(sOpened) AndAlso File.ReadAllLines(sOpened).Length = 2)
+                    End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sSearchPath)
+        End Try
+        Assert.True(File.Exists(sHelp))
+        Assert.Equal(New String() {sHelp, sHelp}, File.ReadAllLines(sOpened))
+    End Sub
+
+    <Fact>
     Public Sub ChoicesComeBackAtTheNextStart()
         For Each sChoice As String() In {New String() {"VB.NET", "Yes"}, New String() {"C#", "No"}}
             RunOnUi(Sub()
