@@ -33,11 +33,10 @@ Public Class clsSyntax : Inherits clsXml
     ''' </summary>
     Private Shared oXmlRootNode As Xml.XmlNode
     ''' <summary>
-    ''' Shared as well, so Name on any instance returns the value of the most recently constructed
-    ''' clsSyntax.
+    ''' Each instance keeps the name and charset of its own file.
     ''' </summary>
-    Private Shared sName As String
-    Private Shared sCharset As String
+    Private sName As String
+    Private sCharset As String
 
     ''' <summary>
     ''' Constructor
@@ -134,7 +133,6 @@ Public Class clsSyntax : Inherits clsXml
     ''' </remarks>
     Public ReadOnly Property Name() As String
         Get
-            ' Read from a shared field, so it reflects the most recently constructed instance.
             Return sName
         End Get
     End Property
@@ -582,6 +580,7 @@ Public Class clsSyntax : Inherits clsXml
             sSub_Without_Entry_Point_Close = ""
             sSub_With_Entry_Point_Close = ""
             sFunction_Without_Parameters = ""
+            sSub_Without_Parameters = ""
             sParameters_Open = ""
             sParameters_Close = ""
             sParameters_Separator = ""

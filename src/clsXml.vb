@@ -472,7 +472,7 @@ Public Class clsXml
 
         ' Set values 
         '
-        CreateNode.InnerText = Security.SecurityElement.Escape(sInnerText)
+        CreateNode.InnerText = sInnerText
         ' The node is created in this document but not attached, so Save does not write it until
         ' it is appended to a node in the tree.
         AppendEditAttribute(CreateNode, "name", sNodeName)

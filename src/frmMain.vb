@@ -40,6 +40,10 @@ Public Class frmMain
     Private bCancelExport As Boolean
     Private bdgSelectedActive As Boolean
     Private bIgnoredgAllSelectionChange As Boolean
+    ''' <summary>
+    ''' The load asked for while BgwEnterDataIntoDataTable was busy; it runs when that one completes.
+    ''' </summary>
+    Private oBgwPending As clsBgwAPI
 
     Private bResolveDependencies As Boolean
     ''' <summary>
@@ -399,6 +403,7 @@ Public Class frmMain
         Dim sResolveYes As String = ""
 
         sResolveYes = clsLanguage.Language.GetText(Name, "tsCmbResolve_YES")
+        If Len(sResolveYes) = 0 Then sResolveYes = "Yes"
 
         oSettings = New clsSettings
         iIndexSyntax = 0
@@ -833,8 +838,9 @@ Public Class frmMain
         Dim sResolveYes As String = ""
 
         sResolveYes = clsLanguage.Language.GetText(Name, "tsCmbResolve_YES")
+        If Len(sResolveYes) = 0 Then sResolveYes = "Yes"
 
-        ' The choice is stored by comparing the displayed text with the translated Yes text.
+        ' The choice is stored by comparing the displayed text with the Yes text the combo shows.
         Me.bResolveDependencies = (Me.tsCmbResolve.Text = sResolveYes)
         Me.oSettings.ResolveDepencies = Me.bResolveDependencies
         Me.oSettings.Save()
@@ -978,15 +984,19 @@ Public Class frmMain
         Dim BgwEnterDataIntoDataTable As New clsBgwAPI
         BgwEnterDataIntoDataTable.oXmlRootNode = oXmlRootNode
         BgwEnterDataIntoDataTable.sTAG = sTag
-        ' The API combo and the Open menu stay disabled until RunWorkerCompleted. A new API
-        ' selection would start another load while this worker is busy, and RunWorkerAsync throws
+        ' The API combo and the Open menu stay disabled until RunWorkerCompleted. A category
+        ' chosen while the worker is busy is loaded when it completes, since RunWorkerAsync throws
         ' on a busy worker.
         Me.EnableDisableOpenAPI(False)
 
         Me.Cursor = Cursors.WaitCursor
         ' The local variable of the same name is the argument object; Me. reaches the
         ' BackgroundWorker field it shadows.
-        Me.BgwEnterDataIntoDataTable.RunWorkerAsync(BgwEnterDataIntoDataTable)
+        If Me.BgwEnterDataIntoDataTable.IsBusy Then
+            Me.oBgwPending = BgwEnterDataIntoDataTable
+        Else
+            Me.BgwEnterDataIntoDataTable.RunWorkerAsync(BgwEnterDataIntoDataTable)
+        End If
     End Sub
 
     Private Sub BgwEnterDataIntoDataTable_DoWork(ByVal sender As Object, _
@@ -1025,6 +1035,12 @@ Public Class frmMain
         Dim oTag As clsBgwAPI
 
         oTag = DirectCast(e.Result, clsBgwAPI)
+        ' A load asked for while this one ran replaces its table.
+        If Me.oBgwPending IsNot Nothing Then
+            Me.BgwEnterDataIntoDataTable.RunWorkerAsync(Me.oBgwPending)
+            Me.oBgwPending = Nothing
+            Exit Sub
+        End If
         ' The new table is swapped in on the UI thread. PrepareDataViews(True) rebinds only dgAll,
         ' leaving dvSelected and its sort untouched.
         Me.dtAll = oTag.DataTable
@@ -1188,14 +1204,16 @@ Public Class frmMain
                 'do nothing - we have the type
 
             Case Else
-                ' Built before the check but used only when the list is not empty, so the list
-                ' never starts with a separator: "" becomes "RECT", then "RECT|POINT".
+                ' Appended only when the list is not empty, so the list never starts with a
+                ' separator: "" becomes "RECT", then "RECT|POINT".
                 s = sRESOLVE_SEPARATOR & sUp
 
                 ' The list is wrapped in separators so its first and last entries match the same
-                ' way as middle ones. Example: sResolve "RECT|POINT" is searched as "|RECT|POINT|"
-                ' for "POINT|", found at position 7, so POINT is not appended again.
-                If InStr(sRESOLVE_SEPARATOR & Me.sResolve & sRESOLVE_SEPARATOR, sUp & sRESOLVE_SEPARATOR) > 0 Then
+                ' way as middle ones, and the name is searched with a separator on each side, so a
+                ' name that ends another (RECT in SMALL_RECT) is not taken for it. Example: sResolve
+                ' "RECT|POINT" is searched as "|RECT|POINT|" for "|POINT|", found at position 6,
+                ' so POINT is not appended again.
+                If InStr(sRESOLVE_SEPARATOR & Me.sResolve & sRESOLVE_SEPARATOR, s & sRESOLVE_SEPARATOR) > 0 Then
                     'already added - do nothing
                 Else
                     Try

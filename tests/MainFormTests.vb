@@ -42,6 +42,8 @@ Public Class MainFormTests
     Public Sub ChoosingACategoryListsItsEntries()
         RunOnUi(Sub()
                     Dim f As frmMain = StartMain()
+                    ' Chosen while the Constants still load, Structures are listed when that load ends.
+                    f.cmbSelection.SelectedIndex = f.cmbSelection.FindStringExact("Constants")
                     SelectCategory(f, "Structures")
                     Assert.Equal(New String() {"FILETIME", "LOGPALETTE", "PALETTEENTRY", "POINT", "RECT", "SYSTEMTIME", "WIN32_FIND_DATA"}, Names(f.dgAll))
                 End Sub)
@@ -138,6 +140,43 @@ Public Class MainFormTests
                     Collect(f, "GetWindowRect")
                     Assert.Equal(8, f.dgSelected.Rows.Count)
                     Assert.DoesNotContain("RECT", Names(f.dgSelected))
+                End Sub)
+
+        ' A type whose name ends another one's is collected too.
+        Dim sTime As String = Path.Combine(clsXml.GetPath("API"), "Time")
+        Directory.CreateDirectory(sTime)
+        File.WriteAllText(Path.Combine(sTime, "declarations.xml"), "<apiinfo version='1.0' api='declarations'><dec name='GetTimeZoneInformationForYear' lib='kernel32' type='Int32'>" &
+                          "<par name='wYear' type='Int16'/><par name='pdtzi' type='DYNAMIC_TIME_ZONE_INFORMATION' ref='1'/><par name='ptzi' type='TIME_ZONE_INFORMATION' ref='1'/></dec></apiinfo>")
+        File.WriteAllText(Path.Combine(sTime, "structures.xml"), "<apiinfo version='1.0' api='structures'><struct name='DYNAMIC_TIME_ZONE_INFORMATION'><var name='Bias' type='Int32'/></struct>" &
+                          "<struct name='TIME_ZONE_INFORMATION'><var name='Bias' type='Int32'/></struct></apiinfo>")
+        Try
+            RunOnUi(Sub()
+                        Dim f As frmMain = StartMain()
+                        f.mnuFileOpen.DropDownItems("Time").PerformClick()
+                        WaitFor(Function() f.tsCmbAPI.Enabled)
+                        SelectItem(f.tsCmbResolve, "Yes")
+                        Collect(f, "GetTimeZoneInformationForYear")
+                        Assert.Equal(New String() {"DYNAMIC_TIME_ZONE_INFORMATION", "GetTimeZoneInformationForYear", "TIME_ZONE_INFORMATION"}, Names(f.dgSelected))
+                    End Sub)
+        Finally
+            Directory.Delete(sTime, True)
+        End Try
+
+        ' Where no language file fits the culture, the English Yes the combo shows still resolves.
+        RunOnUi(Sub()
+                    Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                    Dim oLanguage As Reflection.FieldInfo = GetType(clsLanguage).GetField("oLanguage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                    oLanguage.SetValue(Nothing, Nothing)
+                    Try
+                        Dim f As frmMain = StartMain()
+                        SelectItem(f.tsCmbResolve, "Yes")
+                        Collect(f, "GetWindowRect")
+                        Assert.Contains("RECT", Names(f.dgSelected))
+                    Finally
+                        Threading.Thread.CurrentThread.CurrentCulture = oCulture
+                        oLanguage.SetValue(Nothing, Nothing)
+                    End Try
                 End Sub)
     End Sub
 

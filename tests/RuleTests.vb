@@ -40,14 +40,14 @@ Public Class RuleTests
                     Assert.False(oSettings.ValidFile)
                     Assert.Equal("", oSettings.Syntax)
 
-                    oSettings.APIName = "Win32"
+                    oSettings.APIName = "Win32 & <COM>"
                     oSettings.Language = "en.xml"
                     oSettings.Syntax = "VBNET.xml"
                     oSettings.ResolveDepencies = True
                     oSettings.Save()
 
                     Dim oRead As New clsSettings
-                    Assert.Equal({"Win32", "en.xml", "VBNET.xml"}, {oRead.APIName, oRead.Language, oRead.Syntax})
+                    Assert.Equal({"Win32 & <COM>", "en.xml", "VBNET.xml"}, {oRead.APIName, oRead.Language, oRead.Syntax})
                     Assert.True(oRead.ResolveDepencies)
                 End Sub)
     End Sub
@@ -103,8 +103,9 @@ Public Class RuleTests
     <Fact>
     Public Sub SyntaxReadsItsCharset()
         RunOnUi(Sub()
-                    Assert.Equal("Unicode", New clsSyntax("CSharp.xml").Charset)
+                    Dim oCSharp As New clsSyntax("CSharp.xml")
                     Assert.Equal("ANSI", New clsSyntax("VBNET.xml").Charset)
+                    Assert.Equal({"C#", "Unicode"}, {oCSharp.Name, oCSharp.Charset})
                     Dim oPlain As New clsSyntax(TempFile("plain.xml", "<apiinfo version='1.0' proglang='Plain'/>"))
                     Assert.Equal("Plain", oPlain.Name)
                     Assert.Equal("", oPlain.Charset)
