@@ -370,23 +370,22 @@ Public Class clsAPI
                 sRetVal = sRetVal.Replace("%RETURN_TYPE%", sType)
                 sRetVal = sRetVal.Replace("%PARAMETERS%", sParameters)
 
-                ' The names are crossed: the start variable holds Line_Break_End. The replacement
-                ' below therefore yields end marker, "<br>", CRLF, start marker, the same order
+                ' The replacement below yields end marker, "<br>", CRLF, start marker, the same order
                 ' the parameter separators use. Both are converted first so the trailing cleanup
                 ' compares against the characters actually inserted.
-                Dim sLineBreakStart As String = clsHelpRoutines.ConvertCEscapeSequenceToString(oSyntax.Definitions.Line_Break_End)
-                Dim sLineBreakEnd As String = clsHelpRoutines.ConvertCEscapeSequenceToString(oSyntax.Definitions.Line_Break_Start)
+                Dim sLineBreakEnd As String = clsHelpRoutines.ConvertCEscapeSequenceToString(oSyntax.Definitions.Line_Break_End)
+                Dim sLineBreakStart As String = clsHelpRoutines.ConvertCEscapeSequenceToString(oSyntax.Definitions.Line_Break_Start)
                 If bLineBreaks Then
                     ' Templates mark break points with the two characters backslash and n, not a
                     ' real newline.
-                    sRetVal = sRetVal.Replace("\n", sLineBreakStart & "<br>" & vbCrLf & sLineBreakEnd)
+                    sRetVal = sRetVal.Replace("\n", sLineBreakEnd & "<br>" & vbCrLf & sLineBreakStart)
                     Dim bTryAgain As Boolean = True
                     ' Trailing cleanup: each character found anywhere in either marker, or CR, LF,
                     ' tab or space, is cut from the end one at a time. Then a trailing "<br>" is
                     ' cut and the scan repeats until neither is left.
                     While (bTryAgain)
                         bTryAgain = False
-                        While InStr(sLineBreakEnd & sLineBreakStart & vbCrLf & vbTab & " ", Microsoft.VisualBasic.Right(sRetVal, 1)) > 0
+                        While InStr(sLineBreakStart & sLineBreakEnd & vbCrLf & vbTab & " ", Microsoft.VisualBasic.Right(sRetVal, 1)) > 0
                             sRetVal = Microsoft.VisualBasic.Left(sRetVal, Len(sRetVal) - 1)
                         End While
                         If Microsoft.VisualBasic.Right(sRetVal, 4) = "<br>" Then
@@ -621,7 +620,7 @@ Public Class clsAPI
                     If sVarType = "String" Then
                         bString = True
                         If (Long.TryParse(sVarLength, lLength)) Then
-                            bFixedLengthString = CType(lLength > 0, Boolean)
+                            bFixedLengthString = lLength > 0
                         Else
                             bFixedLengthString = False
                         End If

@@ -502,8 +502,8 @@ Public Class clsXml
         Try
             ' An absent attribute makes GetNamedItem return Nothing and this assignment throw,
             ' which sends control to the catch to create the attribute.
-            Dim oXmlAttributeFImageKeyword As XmlNode = oXmlNode.Attributes.GetNamedItem(sAttributeName)
-            oXmlAttributeFImageKeyword.Value = sAttributeValue
+            Dim oXmlExistingAttribute As XmlNode = oXmlNode.Attributes.GetNamedItem(sAttributeName)
+            oXmlExistingAttribute.Value = sAttributeValue
         Catch ex As Exception
 
             ' The attribute is created by this instance's document, so oXmlNode must belong to
