@@ -81,7 +81,7 @@ Public Class clsSettings
 			sLanguage = Value
 		End Set
 	End Property
-	Public Property ResolveDepencies() As Boolean
+	Public Property ResolveDependencies() As Boolean
 		Get
 			Return Me.bResolveDependencies
 		End Get

@@ -453,7 +453,7 @@ Public Class frmMain
             iIndexSyntax = 0
         End If
 
-        If oSettings.ResolveDepencies = True Then
+        If oSettings.ResolveDependencies = True Then
             ' Setting the index fires ResolveDependenciesSelected, which stores and saves the
             ' choice again.
             Me.tsCmbResolve.SelectedIndex = iIndexAPI
@@ -842,7 +842,7 @@ Public Class frmMain
 
         ' The choice is stored by comparing the displayed text with the Yes text the combo shows.
         Me.bResolveDependencies = (Me.tsCmbResolve.Text = sResolveYes)
-        Me.oSettings.ResolveDepencies = Me.bResolveDependencies
+        Me.oSettings.ResolveDependencies = Me.bResolveDependencies
         Me.oSettings.Save()
     End Sub
 #End Region

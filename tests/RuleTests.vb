@@ -43,12 +43,12 @@ Public Class RuleTests
                     oSettings.APIName = "Win32 & <COM>"
                     oSettings.Language = "en.xml"
                     oSettings.Syntax = "VBNET.xml"
-                    oSettings.ResolveDepencies = True
+                    oSettings.ResolveDependencies = True
                     oSettings.Save()
 
                     Dim oRead As New clsSettings
                     Assert.Equal({"Win32 & <COM>", "en.xml", "VBNET.xml"}, {oRead.APIName, oRead.Language, oRead.Syntax})
-                    Assert.True(oRead.ResolveDepencies)
+                    Assert.True(oRead.ResolveDependencies)
                 End Sub)
     End Sub
 
