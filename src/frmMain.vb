@@ -89,7 +89,7 @@ Public Class frmMain
 
 #Region " Form Events "
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         bdgSelectedActive = False
         ' Translation runs before PrepareMenus, which copies menu texts and tooltips to the
         ' buttons and the context menu, so the copies carry the translated text.
@@ -653,7 +653,7 @@ Public Class frmMain
         Me.dgGotFocus(sender)
     End Sub
 
-    Private Sub dgAll_ItemDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgAll.CellDoubleClick
+    Private Sub dgAll_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgAll.CellDoubleClick
         Dim dgRow As DataGridViewRow = Me.dgAll.Rows(e.RowIndex)
         Me.CopyEntry(dgRow)
     End Sub
@@ -685,7 +685,7 @@ Public Class frmMain
         End Select
     End Sub
 
-    Private Sub dgAll_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgAll.SelectionChanged
+    Private Sub dgAll_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgAll.SelectionChanged
         Me.PrepareHtmlView()
     End Sub
 
@@ -694,7 +694,7 @@ Public Class frmMain
         Me.dgGotFocus(sender)
     End Sub
 
-    Private Sub dgSelected_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgSelected.SelectionChanged
+    Private Sub dgSelected_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgSelected.SelectionChanged
         Me.pnlSelect.Enabled = (Me.dgSelected.SelectedRows.Count > 0)
         Me.PrepareHtmlView()
     End Sub
@@ -773,7 +773,7 @@ Public Class frmMain
         dg.AlternatingRowsDefaultCellStyle.SelectionForeColor = clrFore
     End Sub
 
-    Private Sub tsbCmbSyntax_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCmbSyntax.SelectedIndexChanged
+    Private Sub tsCmbSyntax_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCmbSyntax.SelectedIndexChanged
         Me.SyntaxSelected()
     End Sub
 
@@ -981,21 +981,19 @@ Public Class frmMain
 
 #Region " Background_Work_alter - works 1 "
     Private Sub EnterDataIntoDataTable(ByVal oXmlRootNode As XmlNode, ByVal sTag As String)
-        Dim BgwEnterDataIntoDataTable As New clsBgwAPI
-        BgwEnterDataIntoDataTable.oXmlRootNode = oXmlRootNode
-        BgwEnterDataIntoDataTable.sTAG = sTag
+        Dim oBgwAPI As New clsBgwAPI
+        oBgwAPI.oXmlRootNode = oXmlRootNode
+        oBgwAPI.sTAG = sTag
         ' The API combo and the Open menu stay disabled until RunWorkerCompleted. A category
         ' chosen while the worker is busy is loaded when it completes, since RunWorkerAsync throws
         ' on a busy worker.
         Me.EnableDisableOpenAPI(False)
 
         Me.Cursor = Cursors.WaitCursor
-        ' The local variable of the same name is the argument object; Me. reaches the
-        ' BackgroundWorker field it shadows.
         If Me.BgwEnterDataIntoDataTable.IsBusy Then
-            Me.oBgwPending = BgwEnterDataIntoDataTable
+            Me.oBgwPending = oBgwAPI
         Else
-            Me.BgwEnterDataIntoDataTable.RunWorkerAsync(BgwEnterDataIntoDataTable)
+            Me.BgwEnterDataIntoDataTable.RunWorkerAsync(oBgwAPI)
         End If
     End Sub
 

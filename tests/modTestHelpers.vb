@@ -179,7 +179,7 @@ Friend Module modTestHelpers
     Public Sub Collect(ByVal f As frmMain, ByVal ParamArray sNames() As String)
         For Each sName As String In sNames
             Dim iRow As Integer = f.dgAll.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value.ToString = sName).Index
-            CallHandler(f, "dgAll_ItemDoubleClick", f.dgAll, New DataGridViewCellEventArgs(0, iRow))
+            CallHandler(f, "dgAll_CellDoubleClick", f.dgAll, New DataGridViewCellEventArgs(0, iRow))
         Next
     End Sub
 
