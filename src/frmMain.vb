@@ -269,7 +269,6 @@ Public Class frmMain
             sSortCESD = clsLanguage.Language.GetText(Name, "cmbSort_CESD")
             sSortDSEC = clsLanguage.Language.GetText(Name, "cmbSort_DSEC")
 
-            sResolveYes = clsLanguage.Language.GetText(Name, "tsCmbResolve_YES")
             sResolveNo = clsLanguage.Language.GetText(Name, "tsCmbResolve_NO")
 
             clsLanguage.Language.GetTexts(Name, Me.tslblAPI.Name, sAPI_label, sDummyCaption)
@@ -294,7 +293,7 @@ Public Class frmMain
         If Len(sResolve_label) = 0 Then sResolve_label = "Resolve Dependencies:"
 
         If Len(sResolveNo) = 0 Then sResolveNo = "No"
-        If Len(sResolveYes) = 0 Then sResolveYes = "Yes"
+        sResolveYes = Me.GetResolveYesText()
 
         Me.cmbSort.Items.Clear()
         Me.AddSortEntry(sSortASC, clsSort.SortConstants.Ascending)
@@ -315,6 +314,16 @@ Public Class frmMain
         Me.tsCmbResolve.Items.Add(sResolveNo)
 
     End Sub
+
+    ''' <summary>
+    ''' The Yes entry of tsCmbResolve, which its readers compare with: the language file's text,
+    ''' else "Yes".
+    ''' </summary>
+    Private Function GetResolveYesText() As String
+        Dim sResolveYes As String = clsLanguage.Language.GetText(Name, "tsCmbResolve_YES")
+        If Len(sResolveYes) = 0 Then sResolveYes = "Yes"
+        Return sResolveYes
+    End Function
 
     Private Sub LoadRbTexts()
         'checks if the rb_Visible-Property is True and allows only one to be Checked = True
@@ -402,8 +411,7 @@ Public Class frmMain
 
         Dim sResolveYes As String = ""
 
-        sResolveYes = clsLanguage.Language.GetText(Name, "tsCmbResolve_YES")
-        If Len(sResolveYes) = 0 Then sResolveYes = "Yes"
+        sResolveYes = Me.GetResolveYesText()
 
         oSettings = New clsSettings
         iIndexSyntax = 0
@@ -837,8 +845,7 @@ Public Class frmMain
     Private Sub ResolveDependenciesSelected()
         Dim sResolveYes As String = ""
 
-        sResolveYes = clsLanguage.Language.GetText(Name, "tsCmbResolve_YES")
-        If Len(sResolveYes) = 0 Then sResolveYes = "Yes"
+        sResolveYes = Me.GetResolveYesText()
 
         ' The choice is stored by comparing the displayed text with the Yes text the combo shows.
         Me.bResolveDependencies = (Me.tsCmbResolve.Text = sResolveYes)
